@@ -23,7 +23,7 @@ Partial Public Class credit_rule
         ' The list is filled only on the first request; view state keeps the items across
         ' postbacks.
         If Not IsPostBack Then
-            Dim ds As service.starlink.starlink_ds = [Global].service.get_setting(CStr([Global].starlink_user), CStr([Global].starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
             If Not IsNothing(ds) Then
                 If ds.tblCreditRule.Rows.Count > 0 Then
                     DropDownListKey.Items.Add("[new credit rule]")
@@ -41,7 +41,7 @@ Partial Public Class credit_rule
         End If
         ' The navigation bars are added at run time, so they are rebuilt on every request,
         ' postbacks included.
-        If [Global].isAdministrator() Then
+        If _global.isAdministrator() Then
             Panelbot.Visible = True
             Dim navigationBar_top As New NavWebControl.NavBar()
             navigationBar_top.Font.Size = FontUnit.XXSmall
@@ -106,7 +106,7 @@ err_handler:
     Public Sub load_rec(ByVal key As String)
         Label_message.Text = ""
 
-        Dim ds As service.starlink.starlink_ds = [Global].service.get_setting(CStr([Global].starlink_user), CStr([Global].starlink_password))
+        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
         If Not IsNothing(ds) Then
             Dim rec As starlink_ds.tblCreditRuleRow = ds.tblCreditRule.FindByid(key)
 
@@ -133,7 +133,7 @@ err_handler:
 
     Private Sub Button_Register_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Register.Click
         On Error GoTo err_handler
-        Dim ds As service.starlink.starlink_ds = [Global].service.get_setting(CStr([Global].starlink_user), CStr([Global].starlink_password))
+        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
         If Not IsNothing(ds) Then
 
             ' The "[new credit rule]" entry has no matching row, so choosing it leads to the add
@@ -156,7 +156,7 @@ err_handler:
 
                 ' The whole dataset is sent back as XML, and the service's reply is shown as the
                 ' message.
-                Label_message.Text = "<center>" & [Global].service.set_setting("admin@settings.example", "PASSWORD_HASH_PLACEHOLDER", ds.GetXml()) & "</center>"
+                Label_message.Text = "<center>" & _global.service.set_setting("admin@settings.example", "PASSWORD_HASH_PLACEHOLDER", ds.GetXml()) & "</center>"
             Else
 
                 ' The list holds one entry per rule plus the "[new credit rule]" item, so
@@ -192,7 +192,7 @@ err_handler:
                 DropDownListKey.Items.Add((key + i).ToString)
                 DropDownListKey.SelectedValue = (key + i).ToString
 
-                Label_message.Text = "<center>" & [Global].service.set_setting(CStr([Global].starlink_user), CStr([Global].starlink_password), ds.GetXml()) & "</center>"
+                Label_message.Text = "<center>" & _global.service.set_setting(CStr(_global.starlink_user), CStr(_global.starlink_password), ds.GetXml()) & "</center>"
             End If
         End If
         Exit Sub

@@ -30,7 +30,7 @@ Partial Public Class credit_rule_manager
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents HeaderFooter1 As Global.SiteFooter
+    Protected WithEvents HeaderFooter1 As Global.QuaviNor.SiteFooter
 
     '''<summary>
     '''Label1 control.

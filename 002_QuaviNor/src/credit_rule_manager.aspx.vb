@@ -68,7 +68,7 @@ Partial Public Class credit_rule_manager
 
             Dim my_ds As service.starlink.starlink_ds
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
             ' If the service returns Nothing, the grid is not bound at all on first load.
             If Not IsNothing(my_ds) Then
                 ' Clear before Merge, so rows already held cannot mix with the freshly fetched
@@ -96,7 +96,7 @@ eh:
         ' inactive rules. The same mapping is repeated in ItemCommand and PageIndexChanged.
         If DropDownList_Profile_Status.SelectedIndex = 0 Then 'default case all profile
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) Then
                 Zalvidor_dsX.Clear()
@@ -111,7 +111,7 @@ eh:
             ' Clear before fetching, so a service that returns Nothing leaves an empty grid rather
             ' than stale rows.
             Zalvidor_dsX.Clear()
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                 For i = 0 To my_ds.tblCreditRule.Rows.Count - 1
@@ -134,7 +134,7 @@ eh:
             Dim old_row As service.starlink.starlink_ds.tblCreditRuleRow
 
             Zalvidor_dsX.Clear()
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                 For i = 0 To my_ds.tblCreditRule.Rows.Count - 1
@@ -169,7 +169,7 @@ eh:
         ' Edit leaves the page here, so only remove and other commands go on to rebuild the grid.
         If DropDownList_Profile_Status.SelectedIndex = 0 Then 'default case all profile
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) Then
                 If e.CommandName = "edit" Then
@@ -178,7 +178,7 @@ eh:
                     remove_profile(e.CommandArgument, my_ds)
                     ' The row was only marked deleted. GetXml leaves deleted rows out, so the XML
                     ' sent back to the service no longer holds the removed rule.
-                    starlink.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
+                    _global.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
                     ' Removing a rule can reduce the page count, so return to the first page to
                     ' keep the index in range.
                     DataGridService.CurrentPageIndex = 0
@@ -196,7 +196,7 @@ eh:
             Dim n_row As service.starlink.starlink_ds.tblCreditRuleRow
             Dim old_row As service.starlink.starlink_ds.tblCreditRuleRow
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) Then
 
@@ -204,14 +204,14 @@ eh:
                     Response.Redirect("credit_rule.aspx?key=" & e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, my_ds)
-                    starlink.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
+                    _global.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
                     DataGridService.CurrentPageIndex = 0
                 End If
 
                 Zalvidor_dsX.Clear()
                 ' Fetch again after any removal so the filtered list matches what the service now
                 ' stores, not the local copy.
-                my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+                my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
                 If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                     For i = 0 To my_ds.tblCreditRule.Rows.Count - 1
@@ -232,7 +232,7 @@ eh:
             Dim n_row As service.starlink.starlink_ds.tblCreditRuleRow
             Dim old_row As service.starlink.starlink_ds.tblCreditRuleRow
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) Then
 
@@ -240,12 +240,12 @@ eh:
                     Response.Redirect("credit_rule.aspx?key=" & e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, my_ds)
-                    starlink.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
+                    _global.service.set_setting(starlink_user, starlink_password, my_ds.GetXml)
                     DataGridService.CurrentPageIndex = 0
                 End If
 
                 Zalvidor_dsX.Clear()
-                my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+                my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
                 If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                     For i = 0 To my_ds.tblCreditRule.Rows.Count - 1
@@ -279,7 +279,7 @@ eh:
         Dim my_ds As service.starlink.starlink_ds
         If DropDownList_Profile_Status.SelectedIndex = 0 Then 'default case all profile
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) Then
                 Zalvidor_dsX.Clear()
@@ -293,7 +293,7 @@ eh:
 
             Zalvidor_dsX.Clear()
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                 For i = 0 To my_ds.tblCreditRule.Rows.Count - 1
@@ -315,7 +315,7 @@ eh:
 
             Zalvidor_dsX.Clear()
 
-            my_ds = starlink.service.get_setting(starlink_user, starlink_password)
+            my_ds = _global.service.get_setting(starlink_user, starlink_password)
 
             If Not IsNothing(my_ds) AndAlso my_ds.tblCreditRule.Rows.Count > 0 Then
                 For i = 0 To my_ds.tblCreditRule.Rows.Count - 1

@@ -97,7 +97,7 @@ Err1:
                 addr1 = addr1 + Sender1 + ";"
                 add_log("Client", "sms send to mobile # " & Sender1 & " send to server")
             Next
-            returnVal = _global.service.Send(norvitor_user, addr1, TextBoxMessage.Text, norvitor_user, norvitor_password, True, True, False)
+            returnVal = _global.service.Send(starlink_user, addr1, TextBoxMessage.Text, starlink_user, starlink_password, True, True, False)
             ' ctr counts batches, not numbers, and only those whose reply lacks the "Error:"
             ' prefix.
             If returnVal.StartsWith("Error:") = False Then
@@ -114,7 +114,7 @@ Err1:
                 addr1 = addr1 + Sender1 + ";"
                 add_log("Client", "sms send to mobile # " & Sender1 & " send to server")
             Loop
-            returnVal2 = _global.service.Send(norvitor_user, addr1, TextBoxMessage.Text, norvitor_user, norvitor_password, True, True, False)
+            returnVal2 = _global.service.Send(starlink_user, addr1, TextBoxMessage.Text, starlink_user, starlink_password, True, True, False)
             If returnVal2.StartsWith("Error:") = False Then
                 ctr = ctr + 1
             End If

@@ -101,7 +101,7 @@ Partial Public Class operator_
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents HeaderFooter1 As Global.SiteFooter
+    Protected WithEvents HeaderFooter1 As Global.QuaviNor.SiteFooter
 
     '''<summary>
     '''Panel_Top control.

@@ -51,6 +51,24 @@ Public Class Browser
         Throw New InvalidOperationException("no " & text & " link in the row of " & key)
     End Function
 
+
+    ''' <summary>Pages through the grid from the page shown until a row shows key; False when none does.</summary>
+    Public Function FindRow(ByVal key As String) As Boolean
+        Dim page As Integer = 1
+        Do
+            If Html.Contains(">" & key & "</td>") Then Return True
+            page += 1
+            Dim link As Match = Regex.Match(Html, "__doPostBack\(&#39;([^&]+)&#39;,&#39;&#39;\)"">" & page & "</a>")
+            If Not link.Success Then Return False
+            PostBack(link.Groups(1).Value)
+        Loop
+    End Function
+
+    ''' <summary>The texts of the options of a list box or drop-down list.</summary>
+    Public Function Options(ByVal name As String) As List(Of String)
+        Dim list As Match = Regex.Match(Html, "<select[^>]*name=""" & name & """[^>]*>(.*?)</select>", RegexOptions.Singleline)
+        Return Regex.Matches(list.Groups(1).Value, "<option[^>]*>([^<]*)</option>").Select(Function(m) WebUtility.HtmlDecode(m.Groups(1).Value).Trim()).ToList()
+    End Function
     Private Function Post(ByVal fields As Dictionary(Of String, String)) As Browser
         Dim action As String = WebUtility.HtmlDecode(Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value)
         Dim request As New HttpRequestMessage(HttpMethod.Post, New Uri(Url, action))

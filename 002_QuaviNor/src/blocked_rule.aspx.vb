@@ -36,6 +36,7 @@ Partial Public Class blocked_rule
         On Error GoTo error_handler
 
         If Not User.Identity.IsAuthenticated Then
+            On Error GoTo 0
             Response.Redirect("login.aspx?ReturnUrl=profile.aspx")
         End If
         ' The list is filled only on the first request and relies on view state after that. The
@@ -97,6 +98,7 @@ Partial Public Class blocked_rule
             ' with an administrator account.
             FormsAuthentication.SignOut()
             ''you are not authorized
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
         End If
         Exit Sub

@@ -71,6 +71,7 @@ Public Class blocked_rule_manager
             ' The forms ticket is cleared before the redirect, so the login page starts with no
             ' session.
             FormsAuthentication.SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
         End If
 
@@ -177,6 +178,7 @@ ErrorHandler:
                 If e.CommandName = "edit" Then
                     ' The command argument is the rule key, which the edit page uses to load the
                     ' rule. The key new on that page adds a rule instead.
+                    On Error GoTo 0
                     Response.Redirect("blocked_rule.aspx?key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(CStr(e.CommandArgument), ds)
@@ -197,6 +199,7 @@ ErrorHandler:
             Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
             If Not IsNothing(ds) Then
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("blocked_rule.aspx?key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(CStr(e.CommandArgument), ds)
@@ -231,6 +234,7 @@ ErrorHandler:
             Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
             If Not IsNothing(ds) Then
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("blocked_rule.aspx?key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(CStr(e.CommandArgument), ds)

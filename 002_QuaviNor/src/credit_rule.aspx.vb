@@ -17,6 +17,7 @@ Partial Public Class credit_rule
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo err_handler
         If Not User.Identity.IsAuthenticated Then
+            On Error GoTo 0
             Response.Redirect("login.aspx?ReturnUrl=profile.aspx")
         End If
 
@@ -85,6 +86,7 @@ Partial Public Class credit_rule
             ' Sign out before redirecting, so the same login ticket cannot reach admin pages
             ' again.
             System.Web.Security.FormsAuthentication.SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
 
         End If

@@ -58,6 +58,7 @@ Partial Public Class credit_rule_manager
 
         Else
             System.Web.Security.FormsAuthentication.SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=" & "Please login as starlink administrator" + "&ReturnUrl=profile_manager.aspx")
         End If
 
@@ -173,6 +174,7 @@ eh:
 
             If Not IsNothing(my_ds) Then
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("credit_rule.aspx?key=" & e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, my_ds)
@@ -201,6 +203,7 @@ eh:
             If Not IsNothing(my_ds) Then
 
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("credit_rule.aspx?key=" & e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, my_ds)
@@ -237,6 +240,7 @@ eh:
             If Not IsNothing(my_ds) Then
 
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("credit_rule.aspx?key=" & e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, my_ds)

@@ -18,10 +18,10 @@ Public Class _error
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If Not String.IsNullOrEmpty(Request.Params("url")) Then
+        If Not String.IsNullOrEmpty(Request.QueryString("url")) Then
             ' Both values come from the query string and are HTML-encoded before they go into the
             ' label markup.
-            Label5.Text = "<center> ERROR URL: " & Server.HtmlEncode(Request.Params("url").ToUpper) & "</center>"
+            Label5.Text = "<center> ERROR URL: " & Server.HtmlEncode(Request.QueryString("url").ToUpper) & "</center>"
         End If
         ' Either value may be absent, and its line is then left out.
         If Not String.IsNullOrEmpty(Request.Params("description")) Then

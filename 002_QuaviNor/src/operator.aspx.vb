@@ -32,6 +32,7 @@ Partial Class operator_
         On Error GoTo ErrorHandler
 
         If (Not User.Identity.IsAuthenticated) Then
+            On Error GoTo 0
             Response.Redirect("login.aspx?ReturnUrl=profile.aspx")
         End If
 
@@ -101,6 +102,7 @@ Partial Class operator_
             End If
         Else
             SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator" _
                               & "&ReturnUrl=profile_manager.aspx")
         End If

@@ -63,6 +63,7 @@ Public Class operator_manager
         Else
             ' Non-administrators are signed out and sent to log in.
             System.Web.Security.FormsAuthentication.SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
         End If
 
@@ -94,6 +95,7 @@ ErrorHandler:
         service.get_setting(starlink_user, starlink_password)
         If Not IsNothing(mySet) Then
             If e.CommandName = "edit" Then
+                On Error GoTo 0
                 Response.Redirect("operator.aspx?key=" + e.CommandArgument)
             ElseIf e.CommandName = "remove" Then
                 remove_profile(e.CommandArgument, mySet)

@@ -30,6 +30,7 @@ Partial Class new_profile
 
         ' Anonymous visitors are sent to the login page, which is told to return here afterwards.
         If Not User.Identity.IsAuthenticated Then
+            On Error GoTo 0
             Response.Redirect("login.aspx?ReturnUrl=profile.aspx")
         End If
 

@@ -37,6 +37,7 @@ Partial Public Class profile_manager
             System.Web.Security.FormsAuthentication.SignOut()
             ' Response.Redirect ends the current request, so the list below is not built for a
             ' user who is not an administrator.
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
         End If
         'Put user code to initialize the page here
@@ -270,6 +271,7 @@ hell:
                 If e.CommandName = "edit" Then
                     ' The full key, prefix included, is passed to profile.aspx. Since
                     ' Response.Redirect ends the request, the grid is not rebuilt for an edit.
+                    On Error GoTo 0
                     Response.Redirect("profile.aspx?profile_key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, _dataResult)
@@ -318,6 +320,7 @@ hell:
             _dataResult = _global.service.get_account(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(_dataResult) Then
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("profile.aspx?profile_key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, _dataResult)
@@ -357,6 +360,7 @@ hell:
             _dataResult = _global.service.get_account(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(_dataResult) Then
                 If e.CommandName = "edit" Then
+                    On Error GoTo 0
                     Response.Redirect("profile.aspx?profile_key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(e.CommandArgument, _dataResult)

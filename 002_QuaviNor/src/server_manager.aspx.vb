@@ -57,6 +57,7 @@ Public Class server_manager
             End With
         Else
             FormsAuthentication.SignOut()
+            On Error GoTo 0
             Response.Redirect("login.aspx?message=Please login as starlink administrator&ReturnUrl=profile_manager.aspx")
         End If
 

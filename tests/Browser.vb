@@ -120,7 +120,7 @@ Public Class Browser
     End Function
 
     Private Shared Function Attr(ByVal tag As String, ByVal name As String) As String
-        Dim m As Match = Regex.Match(tag, "\s" & name & "=""([^""]*)""", RegexOptions.IgnoreCase)
+        Dim m As Match = Regex.Match(tag, "(?:^|\s)" & name & "=""([^""]*)""", RegexOptions.IgnoreCase)
         Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), Nothing)
     End Function
 End Class

@@ -83,7 +83,9 @@ Public Class HomeTests
 
     <Fact>
     Public Sub Send_goes_in_batches_of_ten()
+        Assert.Contains(">Report</a>", New Browser().Open("message.aspx").Html)
         Dim b As Browser = Browser.SignedIn("system@starlink", "message.aspx")
+        Assert.Contains(">Get Report</a>", b.Html)
         Dim numbers As String = String.Join(vbCrLf, Enumerable.Range(0, 12).Select(Function(i) (5125550300 + i).ToString()))
         b.Submit("ButtonSubmit", New Dictionary(Of String, String) From {{"TextBoxMobileNumber", numbers}, {"TextBoxMessage", "batch"}})
         Dim replies As List(Of String) = b.Options("ListBox1").Where(Function(l) l.StartsWith("The server took")).ToList()

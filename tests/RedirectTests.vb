@@ -13,6 +13,7 @@ Public Class RedirectTests
                     Assert.Contains("ReturnUrl=profile.aspx", b.Url.Query)
                 Else
                     Assert.Contains("Please login as starlink administrator", b.Html)
+                    Assert.Contains("Welcome, Guest", b.Open("default.aspx").Html)
                 End If
             Next
         Next

@@ -1,4 +1,5 @@
 <%@ Page AutoEventWireup="false" Inherits="QuaviNor.login" %>
+<%-- Sign-in stand-in: see login.aspx.vb. --%>
 <html>
 <head><title>Sign in</title></head>
 <body>

@@ -479,10 +479,6 @@ Namespace service.starlink
                 Return GetType(tblAccountRow)
             End Function
 
-            Public Function NewtblAccountRow() As tblAccountRow
-                Return CType(NewRow(), tblAccountRow)
-            End Function
-
             Public Function FindByLoginID(ByVal LoginID As String) As tblAccountRow
                 Return CType(Rows.Find(LoginID), tblAccountRow)
             End Function

@@ -86,6 +86,10 @@ Public Class ProfileTests
         Dim b As Browser = home.Open(link)
         Assert.NotEqual("", b.Value("TextBoxSMTP"))
         Assert.NotEqual("", b.Value("TextboxSMTPPassword"))
+        ' The page shows the password decrypted: the stored seed holds it only encrypted.
+        Dim seed As String = IO.File.ReadAllText(IO.Path.Combine(AppContext.BaseDirectory, "../../../../stubs/service/starlink_ds.xml"))
+        Assert.Contains("<smtp_password>", seed)
+        Assert.DoesNotContain(b.Value("TextboxSMTPPassword"), seed)
         Dim password As String = Guid.NewGuid().ToString("N")
 
         b.Submit("Button1", New Dictionary(Of String, String) From {

@@ -49,10 +49,6 @@ Namespace service.starlink
                 Return New tblBlockedRuleRow(builder)
             End Function
 
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblBlockedRuleRow)
-            End Function
-
             Public Function NewtblBlockedRuleRow() As tblBlockedRuleRow
                 Return CType(NewRow(), tblBlockedRuleRow)
             End Function
@@ -117,10 +113,6 @@ Namespace service.starlink
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New tblCreditRuleRow(builder)
-            End Function
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblCreditRuleRow)
             End Function
 
             Public Function NewtblCreditRuleRow() As tblCreditRuleRow
@@ -196,10 +188,6 @@ Namespace service.starlink
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New tblSettingRow(builder)
-            End Function
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblSettingRow)
             End Function
 
             Public Function NewtblSettingRow() As tblSettingRow
@@ -295,10 +283,6 @@ Namespace service.starlink
                 Return New tblConfigRow(builder)
             End Function
 
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblConfigRow)
-            End Function
-
         End Class
 
         Public Class tblConfigRow
@@ -337,10 +321,6 @@ Namespace service.starlink
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New tblServerRow(builder)
-            End Function
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblServerRow)
             End Function
 
         End Class
@@ -390,10 +370,6 @@ Namespace service.starlink
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New tblDefaultRow(builder)
-            End Function
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblDefaultRow)
             End Function
 
         End Class
@@ -473,10 +449,6 @@ Namespace service.starlink
 
             Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
                 Return New tblAccountRow(builder)
-            End Function
-
-            Protected Overrides Function GetRowType() As Type
-                Return GetType(tblAccountRow)
             End Function
 
             Public Function FindByLoginID(ByVal LoginID As String) As tblAccountRow

@@ -102,7 +102,7 @@ Public Class Browser
             If chosen IsNot Nothing Then fields(name) = Attr(chosen.Value, "value")
         Next
         For Each m As Match In Regex.Matches(Html, "<textarea\s([^>]*)>(.*?)</textarea>", RegexOptions.Singleline)
-            fields(Attr(m.Groups(1).Value, "name")) = WebUtility.HtmlDecode(m.Groups(2).Value).TrimStart(ControlChars.Cr, ControlChars.Lf)
+            fields(Attr(m.Groups(1).Value, "name")) = Regex.Replace(WebUtility.HtmlDecode(m.Groups(2).Value), "^\r?\n", "")
         Next
         If changes IsNot Nothing Then
             For Each change In changes

@@ -24,6 +24,10 @@ Public Class ProfileTests
         Dim reloaded As Browser = Browser.SignedIn(Admin, "profile.aspx?profile_key=web;bob@starlink")
         Assert.Equal("bob@starlink", reloaded.Value("DropDownListlogin"))
         Assert.Equal("Canada", reloaded.Value("DropDownListCountry"))
+        Assert.Equal("", reloaded.Value("TextboxNotes"))
+        Dim notes As String = vbTab & "first" & vbCrLf & "  second"
+        reloaded.Submit("Button_Register", New Dictionary(Of String, String) From {{"TextboxNotes", notes}})
+        Assert.Equal(notes, Browser.SignedIn(Admin, "profile.aspx?profile_key=web;bob@starlink").Value("TextboxNotes"))
         Dim manager As Browser = Browser.SignedIn(Admin, "profile_manager.aspx")
         Assert.True(manager.FindRow("bob@starlink"))
         Assert.Contains("<td>Mary Ann Smith</td>", manager.Html)

@@ -42,7 +42,8 @@
       <asp:ListItem>500</asp:ListItem><asp:ListItem>1000</asp:ListItem>
     </asp:DropDownList></td></tr>
     <tr><td><asp:Label id="Label7" runat="server">Inbox redirect keyword</asp:Label></td><td><asp:TextBox id="TextBoxInboxRedirectKeyword" runat="server"></asp:TextBox></td></tr>
-    <tr><td><asp:Label id="Label6" runat="server">Notes</asp:Label></td><td><asp:TextBox id="TextboxNotes" runat="server" TextMode="MultiLine"></asp:TextBox></td></tr>
+    <%-- Mono writes a text area's text after the indentation of the panel around it, which a browser keeps and posts back; the text box is rendered without the panel's level. --%>
+    <tr><td><asp:Label id="Label6" runat="server">Notes</asp:Label></td><td><% __output.Indent -= 1; %><asp:TextBox id="TextboxNotes" runat="server" TextMode="MultiLine"></asp:TextBox><% __output.Indent += 1; %></td></tr>
   </table>
   </asp:Panel>
   <asp:Button id="Button_Register" runat="server" Text="Save"></asp:Button>

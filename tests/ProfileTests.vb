@@ -75,6 +75,8 @@ Public Class ProfileTests
         b = Browser.SignedIn(Admin, "profile_manager.aspx")
         b.FindRow("carol@starlink")
         b.PostBack(b.LinkTarget("remove", "carol@starlink"))
+        Assert.EndsWith("/profile_manager.aspx", b.Url.AbsolutePath)
+        Assert.Contains("<td>" & Admin & "</td>", b.Html)
         Assert.False(Browser.SignedIn(Admin, "profile_manager.aspx").FindRow("carol@starlink"))
 
         b = Browser.SignedIn(Admin, "profile_manager.aspx")

@@ -103,6 +103,33 @@ Public Class RuleTests
         Assert.Equal("3", b.Value("DropDownListKey"))
     End Sub
 
+    <Theory>
+    <InlineData("credit_rule")>
+    <InlineData("operator")>
+    Public Sub The_first_rule_can_be_added_when_none_is_left(ByVal kind As String)
+        ' Every rule is removed through the manager, and added back afterwards under ids 1, 2, ….
+        Dim ids As List(Of String) = Browser.SignedIn(Admin, kind & ".aspx").Options("DropDownListKey").Skip(1).ToList()
+        Dim saved As New List(Of Dictionary(Of String, String))
+        For Each id As String In ids
+            Dim form As Dictionary(Of String, String) = Browser.SignedIn(Admin, kind & ".aspx?key=" & id).Form()
+            saved.Add(Fields(kind, "", True).Keys.ToDictionary(Function(k) k, Function(k) If(form.ContainsKey(k), form(k), Nothing)))
+        Next
+        Dim manager As Browser = Browser.SignedIn(Admin, kind & "_manager.aspx")
+        For Each id As String In ids
+            Assert.True(manager.FindRow(id))
+            manager.PostBack(manager.LinkTarget("remove", id))
+        Next
+
+        Dim b As Browser = Browser.SignedIn(Admin, kind & ".aspx")
+        Assert.StartsWith("[new ", Assert.Single(b.Options("DropDownListKey")))
+        For i As Integer = 0 To saved.Count - 1
+            b = Browser.SignedIn(Admin, kind & ".aspx")
+            b.Submit("Button_Register", saved(i))
+            Assert.Contains("The settings are saved.", b.Html)
+            Assert.Equal((i + 1).ToString(), b.Value("DropDownListKey"))
+        Next
+    End Sub
+
     <Fact>
     Public Sub A_credit_that_is_not_a_number_ends_on_the_error_page()
         Dim b As Browser = Browser.SignedIn(Admin, "credit_rule.aspx?key=1")

@@ -105,7 +105,7 @@ Partial Public Class blocked_rule
 error_handler:
         ' Any runtime error in this handler sends the user to the error page with the error
         ' description and the current address.
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     Private Sub DropDownListKey_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDownListKey.SelectedIndexChanged
@@ -186,7 +186,7 @@ error_handler:
         End If
         Exit Sub
 error_handler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
 End Class

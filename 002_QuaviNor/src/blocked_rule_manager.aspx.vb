@@ -89,7 +89,7 @@ Public Class blocked_rule_manager
         End If
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
@@ -163,7 +163,7 @@ ErrorHandler:
         DataBind()
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
@@ -269,7 +269,7 @@ ErrorHandler:
         DataBind()
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
 
     End Sub
 
@@ -334,7 +334,7 @@ ErrorHandler:
         DataBind()
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>

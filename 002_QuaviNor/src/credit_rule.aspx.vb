@@ -26,8 +26,8 @@ Partial Public Class credit_rule
         If Not IsPostBack Then
             Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
             If Not IsNothing(ds) Then
+                DropDownListKey.Items.Add("[new credit rule]")
                 If ds.tblCreditRule.Rows.Count > 0 Then
-                    DropDownListKey.Items.Add("[new credit rule]")
                     Dim i As Long
                     Dim rec As starlink_ds.tblCreditRuleRow
                     For i = 0 To ds.tblCreditRule.Rows.Count - 1
@@ -95,7 +95,7 @@ Partial Public Class credit_rule
 err_handler:
 
         ' Any failing step above ends here, passing the error text and the current URL.
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
 
         Exit Sub
 
@@ -200,6 +200,6 @@ err_handler:
         Exit Sub
 err_handler:
 
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 End Class

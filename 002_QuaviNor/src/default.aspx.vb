@@ -128,14 +128,14 @@ Public Class WebFormDefault
         ' error page.
         Exit Sub
 Exception_Handler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
 
     End Sub
 
     Private Sub Signout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Signout.Click
         FormsAuthentication.SignOut()
         ' ReturnUrl sends the user back to this page after signing in again.
-        Response.Redirect("login.aspx?ReturnUrl=" & Request.Url.ToString())
+        Response.Redirect("login.aspx?ReturnUrl=" & Server.UrlEncode(Request.Url.ToString()))
 
     End Sub
 

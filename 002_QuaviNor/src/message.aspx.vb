@@ -40,7 +40,7 @@ Partial Public Class message
         send_message()
         Exit Sub
 Err1:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
 
     End Sub
 
@@ -126,7 +126,7 @@ Err1:
 
         Exit Sub
 Err1:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
 
     End Sub
 

@@ -40,10 +40,9 @@ Partial Class operator_
         If (Not IsPostBack) Then
 
             Dim ds As starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
-            ' The list, including its placeholder, is only filled when the service returns at
-            ' least one row. With no rows, the FindByText calls below return Nothing, the
-            ' selection raises an error, and the handler redirects.
-            If (Not IsNothing(ds)) AndAlso ds.tblSetting.Rows.Count > 0 Then
+            ' The placeholder is listed even when the service holds no rows yet, so the first
+            ' operator can be created.
+            If (Not IsNothing(ds)) Then
 
                 DropDownListKey.Items.Add("[new operator]")
 
@@ -108,7 +107,7 @@ Partial Class operator_
         End If
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString)
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
     End Sub
 
     Private Sub DropDownListKey_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDownListKey.SelectedIndexChanged
@@ -211,6 +210,6 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString)
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
     End Sub
 End Class

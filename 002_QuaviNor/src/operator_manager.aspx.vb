@@ -83,8 +83,8 @@ Public Class operator_manager
         End If
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description() & _
-                    "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description()) & _
+                    "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     Private Sub ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGridService.ItemCommand
@@ -121,8 +121,8 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description() & _
-            "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description()) & _
+            "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
 
@@ -146,8 +146,8 @@ ErrorHandler:
         Me.DataBind()
         Exit Sub
 ErrorHandler:
-        Response.Redirect("error.aspx?description=" & Err.Description() & _
-            "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description()) & _
+            "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     Public Function remove_profile(ByVal key As String, ByVal ds As service.starlink.starlink_ds) As Boolean

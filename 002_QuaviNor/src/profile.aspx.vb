@@ -253,7 +253,7 @@ Partial Class new_profile
 
         Exit Sub
 error_Renamed:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString)
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
 
     End Sub
 
@@ -433,7 +433,7 @@ error_Renamed:
         Exit Sub
 ' Sends the error description and the current URL to the error page as query parameters.
 error_Renamed:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString)
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
 
     End Sub
 

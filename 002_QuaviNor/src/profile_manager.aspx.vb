@@ -117,7 +117,7 @@ Partial Public Class profile_manager
 hell:
         ' The error description and the address of the current page are passed on to
         ' error.aspx.
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
@@ -241,7 +241,7 @@ hell:
         Exit Sub
 
 hell:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
@@ -402,7 +402,7 @@ hell:
         Me.DataBind()
         Exit Sub
 hell:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
@@ -522,12 +522,13 @@ hell:
 
         Exit Sub
 hell:
-        Response.Redirect("error.aspx?description=" & Err.Description & "&url=" & Request.Url.ToString())
+        Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString()))
     End Sub
 
     ''' <summary>
-    ''' Marks the account row for deletion only in the given dataset; nothing is saved until the
-    ''' caller passes the dataset to set_account. The key must be "prefix;loginID" with exactly
+    ''' Takes the account row out of the given dataset only, so the grid that the caller rebuilds
+    ''' from it no longer reads the row; nothing is saved until the caller passes the dataset to
+    ''' set_account. The key must be "prefix;loginID" with exactly
     ''' two parts, and the account "system@starlink" is never removed. Any error jumps past the
     ''' Return and leaves the default False; the normal path returns True even when no row
     ''' matched.
@@ -543,6 +544,7 @@ hell:
                 account_row = ds.tblAccount.FindByLoginID(parts(UBound(parts)))
                 If Not IsNothing(account_row) Then
                     account_row.Delete()
+                    account_row.AcceptChanges()
                 End If
             End If
         End If

@@ -23,6 +23,8 @@ Namespace service.starlink
         Private Shared Function Load(Of T As {DataSet, New})(ByVal xml As String) As T
             Dim ds As New T
             ds.ReadXml(New StringReader(xml))
+            ' A data set that a web service hands back holds unchanged rows, as loaded from its store.
+            ds.AcceptChanges()
             Return ds
         End Function
 

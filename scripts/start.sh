@@ -3,7 +3,7 @@
 # fastcgi-mono-server4 on 127.0.0.1:${QUAVINOR_FCGI_PORT:-9001} behind nginx.
 set -e
 top=$(cd "$(dirname "$0")/.." && pwd)
-web=$top/002_QuaviNor/src
+web=$top/QuaviNor
 port=${QUAVINOR_PORT:-8080}
 fcgi=${QUAVINOR_FCGI_PORT:-9001}
 run=$top/.run

@@ -1,4 +1,4 @@
-Imports service.norvitor
+Imports service.starlink
 Imports System.Web.UI
 Partial Public Class message
     Inherits System.Web.UI.Page
@@ -20,18 +20,18 @@ Partial Public Class message
         If isAdministrator() Then
             Dim NavBar1 As New NavWebControl.NavBar
             NavBar1.Font.Size = System.Web.UI.WebControls.FontUnit.XXSmall
-            NavBar1.add_nav_item("Home", "default.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Get Report", "report.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Service Manager", "service_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Help [User Guide]", "UG001.pdf", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Home", "default.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Get Report", "report.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Service Manager", "service_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Help [User Guide]", "UG001.pdf", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             Panel_Top.Controls.Add(NavBar1)
         Else
             Dim NavBar1 As New NavWebControl.NavBar
             NavBar1.Font.Size = System.Web.UI.WebControls.FontUnit.XXSmall
-            NavBar1.add_nav_item("Home", "default.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Report", "report.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Service Manager", "service_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
-            NavBar1.add_nav_item("Help [User Guide]", "UG002.pdf", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", pack, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Home", "default.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Report", "report.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Service Manager", "service_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
+            NavBar1.add_nav_item("Help [User Guide]", "UG002.pdf", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             Panel_Top.Controls.Add(NavBar1)
         End If
     End Sub
@@ -47,8 +47,7 @@ Err1:
     Private Sub send_message()
         On Error GoTo Err1
         Dim q As New Queue
-        Dim Sender As String
-        Dim Receipiant As String
+        Dim Recipient As String
         Dim arr1() As String
         Dim arr2() As String
         Dim i As Integer
@@ -59,30 +58,27 @@ Err1:
         arr1 = addr.Split(vbCr)
 
         Dim returnVal As String
-        Dim returnVal2 As String
 
         Dim qt As New Queue
         For i = 0 To arr1.Length - 1
-            Receipiant = arr1(i)
             ' With a colon on the line, only the part after the first colon is taken as the
             ' number.
             arr2 = arr1(i).Split(":")
             If arr2.Length = 1 Then
-                Sender = arr2(LBound(arr2))
+                Recipient = arr2(LBound(arr2))
             Else
-                Sender = arr2(LBound(arr2) + 1)
+                Recipient = arr2(LBound(arr2) + 1)
             End If
-            Sender = Sender.Trim
-            Receipiant = Receipiant.Trim
-            If IsValidAddress(Sender.Trim) Then
+            Recipient = Recipient.Trim
+            If IsValidAddress(Recipient) Then
                 ' qt keeps every accepted number while q is drained on sending, so duplicates are
                 ' matched on the exact trimmed text.
-                If qt.Contains(Sender.Trim) = False Then
-                    q.Enqueue(Sender.Trim)
-                    qt.Enqueue(Sender.Trim)
+                If qt.Contains(Recipient) = False Then
+                    q.Enqueue(Recipient)
+                    qt.Enqueue(Recipient)
                 End If
             Else
-                add_log("Error", "invalid mobile number: " & Sender.Trim & " unable to send.")
+                add_log("Error", "invalid mobile number: " & Recipient & " unable to send.")
             End If
         Next
         Dim ctr1 As Long
@@ -91,11 +87,11 @@ Err1:
         ' numbers send 10, 10, then 5; exactly 20 send 10 here and 10 below.
         Do While q.Count > pack
             Dim addr1 As String = ""
-            For ctr1 = 0 To 9 Step 1
-                Dim Sender1 As String
-                Sender1 = q.Dequeue()
-                addr1 = addr1 + Sender1 + ";"
-                add_log("Client", "sms send to mobile # " & Sender1 & " send to server")
+            For ctr1 = 0 To pack - 1 Step 1
+                Dim Recipient1 As String
+                Recipient1 = q.Dequeue()
+                addr1 = addr1 + Recipient1 + ";"
+                add_log("Client", "sms send to mobile # " & Recipient1 & " send to server")
             Next
             returnVal = _global.service.Send(starlink_user, addr1, TextBoxMessage.Text, starlink_user, starlink_password, True, True, False)
             ' ctr counts batches, not numbers, and only those whose reply lacks the "Error:"
@@ -109,16 +105,16 @@ Err1:
         Do While q.Count > 0
             Dim addr1 As String = ""
             Do While q.Count > 0
-                Dim Sender1 As String
-                Sender1 = q.Dequeue()
-                addr1 = addr1 + Sender1 + ";"
-                add_log("Client", "sms send to mobile # " & Sender1 & " send to server")
+                Dim Recipient1 As String
+                Recipient1 = q.Dequeue()
+                addr1 = addr1 + Recipient1 + ";"
+                add_log("Client", "sms send to mobile # " & Recipient1 & " send to server")
             Loop
-            returnVal2 = _global.service.Send(starlink_user, addr1, TextBoxMessage.Text, starlink_user, starlink_password, True, True, False)
-            If returnVal2.StartsWith("Error:") = False Then
+            returnVal = _global.service.Send(starlink_user, addr1, TextBoxMessage.Text, starlink_user, starlink_password, True, True, False)
+            If returnVal.StartsWith("Error:") = False Then
                 ctr = ctr + 1
             End If
-            add_log("Server", returnVal2)
+            add_log("Server", returnVal)
         Loop
         q = Nothing
 

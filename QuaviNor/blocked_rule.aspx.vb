@@ -85,7 +85,7 @@ Partial Public Class blocked_rule
                     If l_key_value.Equals("new") Then
                         DropDownListKey.Items.FindByText("[new blocked rule]").Selected = True
                     Else
-                        DropDownListKey.Items.FindByText(CType(l_key_value, String)).Selected = True
+                        DropDownListKey.Items.FindByText(l_key_value).Selected = True
                     End If
                 Else
                     DropDownListKey.Items.FindByText("[new blocked rule]").Selected = True
@@ -123,7 +123,7 @@ error_handler:
                 ' Boolean ToString gives "True" or "False". Lower-casing it matches the "true"
                 ' value that the save handler compares against. Clearing the selection first
                 ' leaves only one item marked.
-                RadioButtonListIsActive.Items.findbyvalue(l_tblBlockedRuleRow.is_rule_active.ToString.ToLower).Selected = True
+                RadioButtonListIsActive.Items.FindByValue(l_tblBlockedRuleRow.is_rule_active.ToString.ToLower).Selected = True
             Else
                 ' The active switch keeps its current selection when no row is found.
                 TextBoxMsak.Text = ""

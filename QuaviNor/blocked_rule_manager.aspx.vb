@@ -78,7 +78,7 @@ Public Class blocked_rule_manager
         ' The grid is filled here only on the first request. On postbacks the event handlers
         ' rebuild Netshell_dsX themselves, since it is created empty on each request.
         If Not IsPostBack Then
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             ' If the service returns nothing, the grid is not bound and the page shows no rows.
             If Not IsNothing(ds) Then
                 Netshell_dsX.Clear()
@@ -102,14 +102,14 @@ ErrorHandler:
         ' rules. The same three-way split is repeated in ItemCommand and PageIndexChanged, so they
         ' must stay in step.
         If DropDownList_Profile_Status.SelectedIndex = 0 Then
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 Netshell_dsX.Clear()
                 Netshell_dsX.Merge(ds)
             End If
         ElseIf DropDownList_Profile_Status.SelectedIndex = 1 Then
             Netshell_dsX.Clear()
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 ' An empty source table leaves the filtered table empty, after the Clear above.
                 If ds.tblBlockedRule.Rows.Count > 0 Then
@@ -135,7 +135,7 @@ ErrorHandler:
             End If
         Else
             Netshell_dsX.Clear()
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If ds.tblBlockedRule.Rows.Count > 0 Then
                     Dim i As Long
@@ -173,7 +173,7 @@ ErrorHandler:
     Private Sub ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGridService.ItemCommand
         On Error GoTo ErrorHandler
         If DropDownList_Profile_Status.SelectedIndex = 0 Then
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If e.CommandName = "edit" Then
                     ' The command argument is the rule key, which the edit page uses to load the
@@ -185,7 +185,7 @@ ErrorHandler:
                     ' GetXml writes the rows in their current state. The row marked deleted is
                     ' left out, so the service receives the list without it. It must run after
                     ' remove_profile, on the same copy.
-                    _global.service.set_setting(CStr(_global.starlink_user), CStr(_global.starlink_password), ds.GetXml())
+                    _global.service.set_setting(_global.starlink_user, _global.starlink_password, ds.GetXml())
                     ' A removal can empty the last page, so paging restarts at the first page.
                     DataGridService.CurrentPageIndex = 0
                 End If
@@ -196,21 +196,21 @@ ErrorHandler:
             End If
         ElseIf DropDownList_Profile_Status.SelectedIndex = 1 Then
 
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If e.CommandName = "edit" Then
                     On Error GoTo 0
                     Response.Redirect("blocked_rule.aspx?key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(CStr(e.CommandArgument), ds)
-                    _global.service.set_setting(CStr(_global.starlink_user), CStr(_global.starlink_password), ds.GetXml())
+                    _global.service.set_setting(_global.starlink_user, _global.starlink_password, ds.GetXml())
                     DataGridService.CurrentPageIndex = 0
                 End If
 
                 ' After a removal the filtered views fetch the settings again, so the grid shows
                 ' what the service now holds.
                 Netshell_dsX.Clear()
-                ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+                ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
                 If Not IsNothing(ds) Then
                     If ds.tblBlockedRule.Rows.Count > 0 Then
                         Dim i As Long
@@ -231,18 +231,18 @@ ErrorHandler:
                 End If
             End If
         Else
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If e.CommandName = "edit" Then
                     On Error GoTo 0
                     Response.Redirect("blocked_rule.aspx?key=" + e.CommandArgument)
                 ElseIf e.CommandName = "remove" Then
                     remove_profile(CStr(e.CommandArgument), ds)
-                    _global.service.set_setting(CStr(_global.starlink_user), CStr(_global.starlink_password), ds.GetXml())
+                    _global.service.set_setting(_global.starlink_user, _global.starlink_password, ds.GetXml())
                     DataGridService.CurrentPageIndex = 0
                 End If
                 Netshell_dsX.Clear()
-                ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+                ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
                 If Not IsNothing(ds) Then
                     If ds.tblBlockedRule.Rows.Count > 0 Then
                         Dim i As Long
@@ -280,14 +280,14 @@ ErrorHandler:
     Private Sub PageIndexChanged(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridPageChangedEventArgs) Handles DataGridService.PageIndexChanged
         On Error GoTo ErrorHandler
         If DropDownList_Profile_Status.SelectedIndex = 0 Then
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 Netshell_dsX.Clear()
                 Netshell_dsX.Merge(ds)
             End If
         ElseIf DropDownList_Profile_Status.SelectedIndex = 1 Then
             Netshell_dsX.Clear()
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If ds.tblBlockedRule.Rows.Count > 0 Then
                     Dim i As Long
@@ -308,7 +308,7 @@ ErrorHandler:
             End If
         Else
             Netshell_dsX.Clear()
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 If ds.tblBlockedRule.Rows.Count > 0 Then
                     Dim i As Long

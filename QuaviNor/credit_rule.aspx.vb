@@ -24,7 +24,7 @@ Partial Public Class credit_rule
         ' The list is filled only on the first request; view state keeps the items across
         ' postbacks.
         If Not IsPostBack Then
-            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+            Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
             If Not IsNothing(ds) Then
                 DropDownListKey.Items.Add("[new credit rule]")
                 If ds.tblCreditRule.Rows.Count > 0 Then
@@ -108,7 +108,7 @@ err_handler:
     Public Sub load_rec(ByVal key As String)
         Label_message.Text = ""
 
-        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
         If Not IsNothing(ds) Then
             Dim rec As starlink_ds.tblCreditRuleRow = ds.tblCreditRule.FindByid(key)
 
@@ -135,7 +135,7 @@ err_handler:
 
     Private Sub Button_Register_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Register.Click
         On Error GoTo err_handler
-        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(CStr(_global.starlink_user), CStr(_global.starlink_password))
+        Dim ds As service.starlink.starlink_ds = _global.service.get_setting(_global.starlink_user, _global.starlink_password)
         If Not IsNothing(ds) Then
 
             ' The "[new credit rule]" entry has no matching row, so choosing it leads to the add
@@ -151,9 +151,9 @@ err_handler:
 
                 ' Compares against the same lowercase values that load_rec selects.
                 If RadioButtonListIsActive.SelectedValue.Equals("true") Then
-                    rec.is_rule_active = CBool(True)
+                    rec.is_rule_active = True
                 Else
-                    rec.is_rule_active = CBool(False)
+                    rec.is_rule_active = False
                 End If
 
                 ' The whole dataset is sent back as XML, and the service's reply is shown as the
@@ -177,10 +177,10 @@ err_handler:
                         rec.note = TextBoxNotes.Text
                         If RadioButtonListIsActive.SelectedValue.Equals("true") Then
 
-                            rec.is_rule_active = CBool(True)
+                            rec.is_rule_active = True
                         Else
 
-                            rec.is_rule_active = CBool(False)
+                            rec.is_rule_active = False
                         End If
                         ds.tblCreditRule.Rows.Add(rec)
 
@@ -194,7 +194,7 @@ err_handler:
                 DropDownListKey.Items.Add((key + i).ToString)
                 DropDownListKey.SelectedValue = (key + i).ToString
 
-                Label_message.Text = "<center>" & _global.service.set_setting(CStr(_global.starlink_user), CStr(_global.starlink_password), ds.GetXml()) & "</center>"
+                Label_message.Text = "<center>" & _global.service.set_setting(_global.starlink_user, _global.starlink_password, ds.GetXml()) & "</center>"
             End If
         End If
         Exit Sub

@@ -47,7 +47,7 @@ Partial Class operator_
                 DropDownListKey.Items.Add("[new operator]")
 
                 Dim i As Long
-                Dim row  As  starlink_ds.tblSettingRow
+                Dim row As starlink_ds.tblSettingRow
                 For i = 0 To ds.tblSetting.Rows.Count - 1
                     row = ds.tblSetting.Rows(i)
                     If (Not IsNothing(row)) Then
@@ -63,7 +63,7 @@ Partial Class operator_
             Panelbot.Visible = True
 
             Dim nav_bar_top As New NavWebControl.NavBar
-            nav_bar_top.font.Size = FontUnit.XXSmall
+            nav_bar_top.Font.Size = FontUnit.XXSmall
 
             nav_bar_top.add_nav_item("Home", "default.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             nav_bar_top.add_nav_item("Send Message", "message.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
@@ -73,7 +73,7 @@ Partial Class operator_
 
 
             Dim nav_bar As New NavWebControl.NavBar
-            nav_bar.font.Size = FontUnit.XXSmall
+            nav_bar.Font.Size = FontUnit.XXSmall
             nav_bar.add_nav_item("Profile Manager", "profile_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             nav_bar.add_nav_item("New Operator", "operator.aspx?key=new", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             nav_bar.add_nav_item("Service Manager", "service_manager.aspx", 14, 150, "Hover", "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")

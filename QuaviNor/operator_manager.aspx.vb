@@ -40,24 +40,24 @@ Public Class operator_manager
             nav.Font.Size = System.Web.UI.WebControls.FontUnit.XXSmall
 
             nav.add_nav_item("Home", "default.aspx", _
-                                CStr(14), _
-                                CStr(150), _
+                                14, _
+                                150, _
                                 "Hover", _
-                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", CStr(10), "glow", "", "sound/drip.au")
+                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             nav.add_nav_item("New Operator", "operator.aspx?key=new", _
-                                CStr(14), _
-                                CStr(150), _
+                                14, _
+                                150, _
                                 "Hover", _
-                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", CStr(10), "glow", "", "sound/drip.au")
+                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             nav.add_nav_item("Service Manager", "service_manager.aspx", _
-                                CStr(14), _
-                                CStr(150), "Hover", _
-                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", CStr(10), "glow", "", "sound/drip.au")
+                                14, _
+                                150, "Hover", _
+                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
 
             nav.add_nav_item("Help [User Guide]", "UG001.pdf", _
-                                CStr(14), _
-                                CStr(150), "Hover", _
-                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", CStr(10), "glow", "", "sound/drip.au")
+                                14, _
+                                150, "Hover", _
+                                "#f5f5f5", "#dcdcdc", "#000000", "Verdana", "", 10, "glow", "", "sound/drip.au")
             Panel_Top.Controls.Add(nav)
 
         Else

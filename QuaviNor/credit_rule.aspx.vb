@@ -158,7 +158,7 @@ err_handler:
 
                 ' The whole dataset is sent back as XML, and the service's reply is shown as the
                 ' message.
-                Label_message.Text = "<center>" & _global.service.set_setting("admin@settings.example", "PASSWORD_HASH_PLACEHOLDER", ds.GetXml()) & "</center>"
+                Label_message.Text = "<center>" & _global.service.set_setting(_global.starlink_user, _global.starlink_password, ds.GetXml()) & "</center>"
             Else
 
                 ' The list holds one entry per rule plus the "[new credit rule]" item, so

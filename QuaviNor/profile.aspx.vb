@@ -21,10 +21,10 @@ Partial Class new_profile
     ''' <summary>
     ''' Rebuilds the role-specific menus on every request. On the first request only, it also fills
     ''' the login list and shows one account. Any runtime error raised here, or in load_rec when
-    ''' called from here, jumps to the redirect at error_Renamed.
+    ''' called from here, jumps to the redirect at error_handler.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-         On Error GoTo error_Renamed
+         On Error GoTo error_handler
         Dim ds_account As service.starlink.user_ds
         Dim dr_account As service.starlink.user_ds.tblAccountRow
 
@@ -252,7 +252,7 @@ Partial Class new_profile
         End If
 
         Exit Sub
-error_Renamed:
+error_handler:
         Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
 
     End Sub
@@ -363,7 +363,7 @@ error_Renamed:
     ''' centered in Label_message.
     ''' </summary>
     Private Sub Button_Register_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Register.Click
-        On Error GoTo error_Renamed
+        On Error GoTo error_handler
         Dim ds_account As service.starlink.user_ds
         Dim dr_account As service.starlink.user_ds.tblAccountRow
 
@@ -432,7 +432,7 @@ error_Renamed:
         End If
         Exit Sub
 ' Sends the error description and the current URL to the error page as query parameters.
-error_Renamed:
+error_handler:
         Response.Redirect("error.aspx?description=" & Server.UrlEncode(Err.Description) & "&url=" & Server.UrlEncode(Request.Url.ToString))
 
     End Sub
